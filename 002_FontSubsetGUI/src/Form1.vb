@@ -29,7 +29,7 @@ Public Class Form1
     ''' hand-edited filter.
     ''' </summary>
     Private Sub OnUpdateFilter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoInclude.CheckedChanged, _
-        rdoExclude.CheckedChanged, cboField.TextChanged, cboOperator.TextChanged, txtValue.TextChanged
+        rdoExclude.CheckedChanged, cboField.TextChanged, cboField.SelectedIndexChanged, cboOperator.TextChanged, txtValue.TextChanged
         UpdateFilterText()
     End Sub
 
@@ -124,7 +124,7 @@ Public Class Form1
             Dim ssatextrip_psi As New Process()
             With ssatextrip_psi.StartInfo
                 .CreateNoWindow = True
-                .FileName = "ssatextrip.exe"
+                .FileName = "SSATextRip.exe"
                 .RedirectStandardOutput = True
                 .RedirectStandardError = True
                 .UseShellExecute = False
