@@ -11,7 +11,7 @@ Namespace Global.SAPStudio.Utils
         ''' </summary>
         Public Shared Function DetectEncoding(ByVal source As Byte()) As Encoding
             If source.Length >= 3 AndAlso source(0) = &HEF AndAlso source(1) = &HBB AndAlso source(2) = &HBF Then
-                Return New UTF8Encoding(True)
+                Return Encoding.UTF8
             End If
             If source.Length >= 2 AndAlso source(0) = &HFF AndAlso source(1) = &HFE Then
                 Return Encoding.Unicode
@@ -21,7 +21,7 @@ Namespace Global.SAPStudio.Utils
             End If
             Try
                 Call New UTF8Encoding(False, True).GetString(source)
-                Return New UTF8Encoding(False)
+                Return Encoding.UTF8
             Catch ex As DecoderFallbackException
                 Return Encoding.Default
             End Try
