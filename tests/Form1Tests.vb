@@ -114,7 +114,7 @@ Public Class Form1Tests
             Find(Of CheckBox)(f, "chkRandomFN").Checked = True
             Assert.Equal("""a.ttf"" ""b.ttf"" - -r", f.MakeSubsetFontArgs())
             Find(Of ComboBox)(f, "cboField").SelectedItem = "actor"
-            Assert.Equal("""c.txt"" -e:GBK i,actor,=,", f.MakeSSATextRipArgs())
+            Assert.Equal("""c.txt"" -e:GBK ""i,actor,=,""", f.MakeSSATextRipArgs())
             Find(Of ListBox)(f, "lstAssocSubs").Items.AddRange({"a.ass::b.ass", "c.ass::d.ass"})
             Assert.Equal(" -f ""a.ass::b.ass"" -f ""c.ass::d.ass""", f.MakeSSARepFontArgs())
         End Using

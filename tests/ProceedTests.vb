@@ -8,7 +8,7 @@ Public Class ProceedTests
         "Style: Default,DejaVu Sans,20,&H00FFFFFF,&H000000FF,&H00000000,&H00000000,0,0,0,0,100,100,0,0,1,2,2,2,10,10,10,1" & vbLf &
         "[Events]" & vbLf &
         "Dialogue: 0,0:00:01.00,0:00:02.00,Default,,0,0,0,,ABC" & vbLf &
-        "Dialogue: 0,0:00:02.00,0:00:03.00,Sign,,0,0,0,,{\fnDejaVu Sans}xyz" & vbLf
+        "Dialogue: 0,0:00:02.00,0:00:03.00,Sign Top,,0,0,0,,{\fnDejaVu Sans}xyz" & vbLf
 
     Private ReadOnly dir As String = NewDir()
     Private ReadOnly newFont As String = Path.Combine(dir, "new.ttf")
@@ -52,7 +52,7 @@ Public Class ProceedTests
         Using f As Form1 = ShowForm1()
             Fill(f, DejaVuSans, Write("subs.ass", Subtitle))
             Find(Of CheckBox)(f, "chkEnableFilter").Checked = True
-            Find(Of TextBox)(f, "txtValue").Text = "Sign"
+            Find(Of TextBox)(f, "txtValue").Text = "Sign Top"
             Find(Of ComboBox)(f, "cboField").SelectedItem = "style"
             Assert.Equal("Operation completed successfully", Proceed(f))
         End Using
@@ -73,6 +73,18 @@ Public Class ProceedTests
         Assert.NotEqual("DejaVu Sans", name)
         Assert.Contains("Style: Default," & name & ",20,", File.ReadAllText(output))
         Assert.Contains("{\fn" & name & "}xyz", File.ReadAllText(output))
+    End Sub
+
+    <Fact>
+    Public Sub RenamingErrorsReachTheLog()
+        Using f As Form1 = ShowForm1()
+            Fill(f, DejaVuSans, Write("chars.txt", "xyz"))
+            Find(Of CheckBox)(f, "chkRandomFN").Checked = True
+            Find(Of CheckBox)(f, "chkSaveLog").Checked = True
+            Find(Of ListBox)(f, "lstAssocSubs").Items.Add(Path.Combine(dir, "missing.ass") & "::" & Path.Combine(dir, "out.ass"))
+            Assert.Equal("Error", Proceed(f))
+        End Using
+        Assert.Contains("missing.ass", File.ReadAllText(newFont & ".log"))
     End Sub
 
     <Fact>

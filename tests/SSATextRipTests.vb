@@ -44,6 +44,8 @@ Public Class SSATextRipTests
         Dim r = Rip(file, "i,style,=,default r,text,contains,WORLD")
         Assert.Equal(0, r.Code)
         Assert.Equal("Third\Nline" & vbLf, Encoding.UTF8.GetString(r.Out))
+        r = Rip(Save(Subtitle.Replace(vbLf, vbCrLf), Encoding.UTF8), "i,text,endswith,world")
+        Assert.Equal("Hello, world" & vbLf, Encoding.UTF8.GetString(r.Out))
         r = Rip(file, "i,style,=,nothing")
         Assert.Equal(1, r.Code)
         Assert.Contains("Error: Filters removed all lines", r.Err)

@@ -165,9 +165,10 @@ Module Module1
     Public Function ParseSSA(ByVal content As String) As List(Of Dictionary(Of String, String))
         ' Built once per process because it is Static. Anything before the layer digits is
         ' skipped, and the three margin numbers are matched but not captured. Text runs to the end
-        ' of the line, so "Dialogue: 0,0:00:01.00,0:00:03.50,Default,,0,0,0,,Hello, world" gives
-        ' layer "0" and text "Hello, world".
-        Static linePattern As New Regex("^Dialogue:[^,]*?(?<layer>\d+),(?<starttime>\d{1,2}:\d{2}:\d{2}\.\d{2}),(?<endtime>\d{1,2}:\d{2}:\d{2}\.\d{2}),(?<style>[^,]*),(?<actor>[^,]*),\d+,\d+,\d+,(?<effect>[^,]*),(?<text>.+)$", RegexOptions.IgnoreCase Or RegexOptions.Multiline Or RegexOptions.ExplicitCapture Or RegexOptions.Compiled)
+        ' of the line, less the carriage return of a Windows line end, so
+        ' "Dialogue: 0,0:00:01.00,0:00:03.50,Default,,0,0,0,,Hello, world" gives layer "0" and text
+        ' "Hello, world".
+        Static linePattern As New Regex("^Dialogue:[^,]*?(?<layer>\d+),(?<starttime>\d{1,2}:\d{2}:\d{2}\.\d{2}),(?<endtime>\d{1,2}:\d{2}:\d{2}\.\d{2}),(?<style>[^,]*),(?<actor>[^,]*),\d+,\d+,\d+,(?<effect>[^,]*),(?<text>.+?)\r?$", RegexOptions.IgnoreCase Or RegexOptions.Multiline Or RegexOptions.ExplicitCapture Or RegexOptions.Compiled)
 
         Dim result As New List(Of Dictionary(Of String, String))
 

@@ -74,6 +74,8 @@ Public Class Form1
 
     Private Sub btnProceed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProceed.Click
         Dim ssasubs_psi As Process = Nothing
+        Dim ssasubs_out As Task(Of String) = Nothing
+        Dim ssasubs_err As Task(Of String) = Nothing
 
         Dim subset_psi As New Process()
         Dim log_sb As New StringBuilder()
@@ -93,6 +95,10 @@ Public Class Form1
                 .RedirectStandardInput = True
             End With
             ssasubs_psi.Start()
+            ' Both outputs are read in the background from the start, so that a full pipe can't
+            ' stop the chain.
+            ssasubs_out = ssasubs_psi.StandardOutput.ReadToEndAsync()
+            ssasubs_err = ssasubs_psi.StandardError.ReadToEndAsync()
         End If
 
         With subset_psi.StartInfo
@@ -109,6 +115,8 @@ Public Class Form1
             End If
         End With
         subset_psi.Start()
+        ' Without SSARepFont nothing else reads subsetfont's stdout, so it is read for the log.
+        Dim subset_out As Task(Of String) = If(ssasubs_psi Is Nothing, subset_psi.StandardOutput.ReadToEndAsync(), Nothing)
 
         ' Pipes subsetfont's stdout into SSARepFont's stdin in the background, matching the " |
         ' %SSAREPFONT%" stage of the batch file.
@@ -152,9 +160,11 @@ Public Class Form1
         log_sb.AppendLine(subset_psi.StandardError.ReadToEnd())
 
         subset_psi.WaitForExit()
+        If subset_out IsNot Nothing Then log_sb.AppendLine(subset_out.Result)
 
         If ssasubs_psi IsNot Nothing Then
-            log_sb.AppendLine(ssasubs_psi.StandardOutput.ReadToEnd())
+            log_sb.AppendLine(ssasubs_out.Result)
+            log_sb.AppendLine(ssasubs_err.Result)
             ssasubs_psi.WaitForExit()
         End If
 
@@ -178,12 +188,13 @@ Public Class Form1
     End Sub
 
     Function MakeSSATextRipArgs() As String
-        ' Example: "subs.ass" -e:UTF-8 i,style,=,Default. The filter text is appended unquoted.
+        ' Example: "subs.ass" -e:UTF-8 "i,style,=,Default". The filter is quoted, so a value with a
+        ' space stays one argument.
         Dim ssatext_args As New StringBuilder(String.Format("""{0}""", txtCharList.Text))
         If Not String.IsNullOrEmpty(cboEncoding.Text) Then
             ssatext_args.Append(" -e:" + cboEncoding.Text)
         End If
-        ssatext_args.Append(" " + txtFilter.Text)
+        ssatext_args.AppendFormat(" ""{0}""", txtFilter.Text)
         Return ssatext_args.ToString()
     End Function
 
