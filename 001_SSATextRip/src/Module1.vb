@@ -90,9 +90,7 @@ Module Module1
         ' exception fallback makes unencodable characters fail instead of silently becoming "?".
         Dim output As Encoding = DirectCast(Console.OutputEncoding.Clone(), Encoding)
         output.EncoderFallback = New EncoderExceptionFallback()
-        Dim o As Stream = Console.OpenStandardOutput()
-        Using o
-
+        Using o As Stream = Console.OpenStandardOutput()
             Dim data As Byte()
             Try
                 data = output.GetBytes(outputString)
@@ -182,7 +180,7 @@ Module Module1
         For Each m As Match In matches
             Dim d As New Dictionary(Of String, String)
             ' Group 0 is stored too, under the key "0", holding the whole matched line.
-            For i As Integer = 0 To (m.Groups.Count - 1)
+            For i As Integer = 0 To m.Groups.Count - 1
                 d.Add(linePattern.GroupNameFromNumber(i), m.Groups(i).Value)
             Next
             result.Add(d)
