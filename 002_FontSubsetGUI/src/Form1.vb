@@ -73,18 +73,18 @@ Public Class Form1
     End Sub
 
     Private Sub btnProceed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProceed.Click
-        Dim ssasubs_psi As Process = Nothing
+        Dim ssasubs_proc As Process = Nothing
         Dim ssasubs_out As Task(Of String) = Nothing
         Dim ssasubs_err As Task(Of String) = Nothing
 
-        Dim subset_psi As New Process()
+        Dim subset_proc As New Process()
         Dim log_sb As New StringBuilder()
 
         ' SSARepFont runs only when renaming is on and at least one subtitle pair is listed. With
         ' an empty list, -r is still passed to subsetfont.
         If chkRandomFN.Checked AndAlso lstAssocSubs.Items.Count > 0 Then
-            ssasubs_psi = New Process()
-            With ssasubs_psi.StartInfo
+            ssasubs_proc = New Process()
+            With ssasubs_proc.StartInfo
                 .CreateNoWindow = True
                 .FileName = "SSARepFont.exe"
                 .RedirectStandardOutput = True
@@ -94,14 +94,14 @@ Public Class Form1
                 .Arguments = MakeSSARepFontArgs()
                 .RedirectStandardInput = True
             End With
-            ssasubs_psi.Start()
+            ssasubs_proc.Start()
             ' Both outputs are read in the background from the start, so that a full pipe can't
             ' stop the chain.
-            ssasubs_out = ssasubs_psi.StandardOutput.ReadToEndAsync()
-            ssasubs_err = ssasubs_psi.StandardError.ReadToEndAsync()
+            ssasubs_out = ssasubs_proc.StandardOutput.ReadToEndAsync()
+            ssasubs_err = ssasubs_proc.StandardError.ReadToEndAsync()
         End If
 
-        With subset_psi.StartInfo
+        With subset_proc.StartInfo
             .CreateNoWindow = True
             .FileName = "subsetfont.exe"
             .RedirectStandardOutput = True
@@ -114,23 +114,23 @@ Public Class Form1
                 .RedirectStandardInput = True
             End If
         End With
-        subset_psi.Start()
+        subset_proc.Start()
         ' Without SSARepFont nothing else reads subsetfont's stdout, so it is read for the log.
-        Dim subset_out As Task(Of String) = If(ssasubs_psi Is Nothing, subset_psi.StandardOutput.ReadToEndAsync(), Nothing)
+        Dim subset_out As Task(Of String) = If(ssasubs_proc Is Nothing, subset_proc.StandardOutput.ReadToEndAsync(), Nothing)
 
         ' Pipes subsetfont's stdout into SSARepFont's stdin in the background, matching the " |
         ' %SSAREPFONT%" stage of the batch file.
-        If ssasubs_psi IsNot Nothing Then
+        If ssasubs_proc IsNot Nothing Then
             Dim info As New StreamForwardInfo
-            info.From = subset_psi.StandardOutput.BaseStream
-            info.To = ssasubs_psi.StandardInput.BaseStream
+            info.From = subset_proc.StandardOutput.BaseStream
+            info.To = ssasubs_proc.StandardInput.BaseStream
             info.Buffer = New Byte(4095) {}
             ForwardStream(info)
         End If
 
         If chkEnableFilter.Checked Then
-            Dim ssatextrip_psi As New Process()
-            With ssatextrip_psi.StartInfo
+            Dim ssatextrip_proc As New Process()
+            With ssatextrip_proc.StartInfo
                 .CreateNoWindow = True
                 .FileName = "SSATextRip.exe"
                 .RedirectStandardOutput = True
@@ -139,33 +139,33 @@ Public Class Form1
                 .WindowStyle = ProcessWindowStyle.Hidden
                 .Arguments = MakeSSATextRipArgs()
             End With
-            ssatextrip_psi.Start()
+            ssatextrip_proc.Start()
 
             ' Pipes the filtered subtitle text into subsetfont's stdin. This only works because
             ' MakeSubsetFontArgs passes "-" in place of a char list file when the filter is on.
             Dim info As New StreamForwardInfo
-            info.From = ssatextrip_psi.StandardOutput.BaseStream
-            info.To = subset_psi.StandardInput.BaseStream
+            info.From = ssatextrip_proc.StandardOutput.BaseStream
+            info.To = subset_proc.StandardInput.BaseStream
             info.Buffer = New Byte(4095) {}
             ForwardStream(info)
 
             ' Reads stderr to the end before waiting. Waiting first can deadlock once the child
             ' fills the stderr pipe.
-            log_sb.AppendLine(ssatextrip_psi.StandardError.ReadToEnd())
+            log_sb.AppendLine(ssatextrip_proc.StandardError.ReadToEnd())
 
-            ssatextrip_psi.WaitForExit()
-            ssatextrip_psi.Dispose()
+            ssatextrip_proc.WaitForExit()
+            ssatextrip_proc.Dispose()
         End If
 
-        log_sb.AppendLine(subset_psi.StandardError.ReadToEnd())
+        log_sb.AppendLine(subset_proc.StandardError.ReadToEnd())
 
-        subset_psi.WaitForExit()
+        subset_proc.WaitForExit()
         If subset_out IsNot Nothing Then log_sb.AppendLine(subset_out.Result)
 
-        If ssasubs_psi IsNot Nothing Then
+        If ssasubs_proc IsNot Nothing Then
             log_sb.AppendLine(ssasubs_out.Result)
             log_sb.AppendLine(ssasubs_err.Result)
-            ssasubs_psi.WaitForExit()
+            ssasubs_proc.WaitForExit()
         End If
 
         If chkSaveLog.Checked Then
@@ -174,16 +174,16 @@ Public Class Form1
         End If
 
         ' Success counts only the subsetfont exit code, plus SSARepFont's when it was started.
-        If subset_psi.ExitCode = 0 AndAlso (ssasubs_psi Is Nothing OrElse ssasubs_psi.ExitCode = 0) Then
+        If subset_proc.ExitCode = 0 AndAlso (ssasubs_proc Is Nothing OrElse ssasubs_proc.ExitCode = 0) Then
             MessageBox.Show(log_sb.ToString(), "Operation completed successfully", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show(log_sb.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
-        subset_psi.Dispose()
-        If ssasubs_psi IsNot Nothing Then
-            ssasubs_psi.Dispose()
-            ssasubs_psi = Nothing
+        subset_proc.Dispose()
+        If ssasubs_proc IsNot Nothing Then
+            ssasubs_proc.Dispose()
+            ssasubs_proc = Nothing
         End If
     End Sub
 
