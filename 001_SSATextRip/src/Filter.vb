@@ -23,31 +23,31 @@ Public Class Filter
         End If
 
         For Each f As String In filters
-            Dim temp() As String = f.Split(","c)
+            Dim parts() As String = f.Split(","c)
 
             ' A trailing comma still yields four parts, so "i,text,=," compares against an empty
             ' value.
-            If temp.Length < 4 Then
+            If parts.Length < 4 Then
                 Throw New Exception(String.Format("Syntax error: {0}", f))
             End If
 
             ' Verb, field and operator lookups use the default dictionary comparer, so they are
             ' case-sensitive. "I" or "Style" is rejected.
-            If Not _verbList.ContainsKey(temp(0)) Then
-                Throw New Exception(String.Format("Invalid verb: {0} ({1})", temp(0), f))
+            If Not _verbList.ContainsKey(parts(0)) Then
+                Throw New Exception(String.Format("Invalid verb: {0} ({1})", parts(0), f))
             End If
 
-            If Not source(0).ContainsKey(temp(1)) Then
-                Throw New Exception(String.Format("Invalid field name: {0} ({1})", temp(1), f))
+            If Not source(0).ContainsKey(parts(1)) Then
+                Throw New Exception(String.Format("Invalid field name: {0} ({1})", parts(1), f))
             End If
 
-            If Not _opList.ContainsKey(temp(2)) Then
-                Throw New Exception(String.Format("Invalid operator: {0} ({1})", temp(2), f))
+            If Not _opList.ContainsKey(parts(2)) Then
+                Throw New Exception(String.Format("Invalid operator: {0} ({1})", parts(2), f))
             End If
 
-            Dim operand As String = String.Join(",", temp, 3, temp.Length - 3)
+            Dim operand As String = String.Join(",", parts, 3, parts.Length - 3)
 
-            _verbList(temp(0)).Invoke(source, result, temp(1), New ConditionChecker(_opList(temp(2)), operand))
+            _verbList(parts(0)).Invoke(source, result, parts(1), New ConditionChecker(_opList(parts(2)), operand))
         Next
     End Sub
 
@@ -177,27 +177,27 @@ Public Class Filter
         <VerbAttribute("k", "Keep lines that matches the condition in result, remove others")> _
         Public Shared Sub Keep(ByVal source As List(Of Dictionary(Of String, String)), ByVal result As List(Of Dictionary(Of String, String)), ByVal fieldName As String, ByVal checker As ConditionCheckerDelegate)
             ' Matches are collected first because removing from result while enumerating it would
-            ' throw. If a line was added twice, both copies land in temp and both are removed.
-            Dim temp As New List(Of Dictionary(Of String, String))
+            ' throw. If a line was added twice, both copies land in toRemove and both are removed.
+            Dim toRemove As New List(Of Dictionary(Of String, String))
             For Each d As Dictionary(Of String, String) In result
                 If Not checker.Invoke(d(fieldName)) Then
-                    temp.Add(d)
+                    toRemove.Add(d)
                 End If
             Next
-            For Each d As Dictionary(Of String, String) In temp
+            For Each d As Dictionary(Of String, String) In toRemove
                 result.Remove(d)
             Next
         End Sub
 
         <VerbAttribute("r", "Remove lines that matches the condition from result")> _
         Public Shared Sub Remove(ByVal source As List(Of Dictionary(Of String, String)), ByVal result As List(Of Dictionary(Of String, String)), ByVal fieldName As String, ByVal checker As ConditionCheckerDelegate)
-            Dim temp As New List(Of Dictionary(Of String, String))
+            Dim toRemove As New List(Of Dictionary(Of String, String))
             For Each d As Dictionary(Of String, String) In result
                 If checker.Invoke(d(fieldName)) Then
-                    temp.Add(d)
+                    toRemove.Add(d)
                 End If
             Next
-            For Each d As Dictionary(Of String, String) In temp
+            For Each d As Dictionary(Of String, String) In toRemove
                 result.Remove(d)
             Next
         End Sub
@@ -211,7 +211,7 @@ Public Class Filter
     Private Class Operators
 
         <OperatorAttribute("=")> _
-        Public Shared Function [Equal](ByVal fieldValue As String, ByVal operand As String) As Boolean
+        Public Shared Function Equal(ByVal fieldValue As String, ByVal operand As String) As Boolean
             Return fieldValue.ToLower() = operand.ToLower()
         End Function
 
@@ -241,9 +241,9 @@ Public Class Filter
         ''' </summary>
         <OperatorAttribute("between")> _
         Public Shared Function Between(ByVal fieldValue As String, ByVal operand As String) As Boolean
-            Dim temp() As String = operand.Split(","c)
+            Dim times() As String = operand.Split(","c)
 
-            If temp.Length <> 2 Then
+            If times.Length <> 2 Then
                 Throw New Exception("Operand of this operator must be two timecodes separated by "",""")
             End If
 
@@ -253,11 +253,11 @@ Public Class Filter
                 Throw New Exception("Field that this operator applies to must be a timecodes")
             End If
 
-            If Not TimeSpan.TryParse(temp(0), start) Then
+            If Not TimeSpan.TryParse(times(0), start) Then
                 Throw New Exception("Invalid timecode in the operand")
             End If
 
-            If Not TimeSpan.TryParse(temp(1), [end]) Then
+            If Not TimeSpan.TryParse(times(1), [end]) Then
                 Throw New Exception("Invalid timecode in the operand")
             End If
 
@@ -284,8 +284,8 @@ Public Class Filter
             Return Me._op.Invoke(value, Me._operand)
         End Function
 
-        Public Shared Widening Operator CType(ByVal [this] As ConditionChecker) As ConditionCheckerDelegate
-            Return AddressOf [this].Check
+        Public Shared Widening Operator CType(ByVal checker As ConditionChecker) As ConditionCheckerDelegate
+            Return AddressOf checker.Check
         End Operator
 
         Private _op As [Operator]
